@@ -30,11 +30,13 @@ Namespace Microsoft.LightSwitch.ServerGenerated.Implementation
 
         Public Property TypeMapping As ITypeMappingProvider Implements IDataServiceImplementation.TypeMapping
 
-        ''' <summary>Opened on first use; the store's tables are made on the first open of the process.</summary>
+        ''' <summary>Opened on first use, with the entity classes of the context's assembly; the
+        ''' store's tables are made on the first open of the process.</summary>
         Protected ReadOnly Property Context As TContext
             Get
                 If _context Is Nothing Then
                     _context = CreateObjectContext()
+                    _context.MetadataWorkspace.LoadFromAssembly(GetType(TContext).Assembly)
                     If Not _storeCreated AndAlso Not _context.DatabaseExists() Then _context.CreateDatabase()
                     _storeCreated = True
                 End If
