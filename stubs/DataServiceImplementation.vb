@@ -86,10 +86,10 @@ Namespace Microsoft.LightSwitch.ServerGenerated.Implementation
         End Function
 
         Public Function Find(entitySetName As String, id As Integer) As IEntityImplementation Implements IDataServiceImplementation.Find
-            ImplementationTypeOf(entitySetName)
+            Dim key As New EntityKey(EntitySetOf(entitySetName).EntityContainer.Name & "." & entitySetName, "Id", id)
             Demand(entitySetName, "Read")
             Dim entity As Object = Nothing
-            If Not Context.TryGetObjectByKey(New EntityKey(Context.DefaultContainerName & "." & entitySetName, "Id", id), entity) Then
+            If Not Context.TryGetObjectByKey(key, entity) Then
                 Throw New KeyNotFoundException("No " & entitySetName & " with Id " & id)
             End If
             Return DirectCast(entity, IEntityImplementation)
@@ -122,13 +122,17 @@ Namespace Microsoft.LightSwitch.ServerGenerated.Implementation
             Return implementation
         End Function
 
-        ''' <summary>The set's definition type (named as its element type), mapped to its implementation.</summary>
-        Private Function ImplementationTypeOf(entitySetName As String) As Type
+        Private Function EntitySetOf(entitySetName As String) As EntitySet
             Dim entitySet As EntitySet = Nothing
             If Not Context.MetadataWorkspace.GetEntityContainer(Context.DefaultContainerName, DataSpace.CSpace).TryGetEntitySetByName(entitySetName, False, entitySet) Then
                 Throw New ArgumentException("No entity set " & entitySetName)
             End If
-            Return TypeMapping.GetImplementationType(GetType(TContext).Assembly.GetType(entitySet.ElementType.FullName, True))
+            Return entitySet
+        End Function
+
+        ''' <summary>The set's definition type (named as its element type), mapped to its implementation.</summary>
+        Private Function ImplementationTypeOf(entitySetName As String) As Type
+            Return TypeMapping.GetImplementationType(GetType(TContext).Assembly.GetType(EntitySetOf(entitySetName).ElementType.FullName, True))
         End Function
 
         ''' <summary>Asks the data service's handler EntitySet_CanOperation; a set without one is allowed.</summary>
