@@ -43,7 +43,13 @@ Public Module Program
             Case "user"
                 User.SignIn(words.Skip(1).Select(Function(name) CStr(Member(GetType(Permissions), name, "permission").GetValue(Nothing))).ToArray())
             Case "add"
-                Assign(data.CreateEntity(words(1), New EntityImplementationHost()), words.Skip(2))
+                Dim entity = data.CreateEntity(words(1), New EntityImplementationHost())
+                Try
+                    Assign(entity, words.Skip(2))
+                Catch
+                    data.Delete(entity) ' a record whose fields could not be given is not added
+                    Throw
+                End Try
             Case "set"
                 Assign(data.Find(words(1), CInt(words(2))), words.Skip(3))
             Case "delete"
