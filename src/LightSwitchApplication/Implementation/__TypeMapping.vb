@@ -4,7 +4,6 @@ Imports Microsoft.LightSwitch
 Imports Microsoft.LightSwitch.Framework
 Imports Microsoft.LightSwitch.Framework.Server
 
-#Disable Warning BC42016 ' Conversion from 'Boolean' to 'String' is not implicit.
 Namespace LightSwitchApplication.Implementation
 
     ''' <summary>
@@ -44,4 +43,3 @@ Namespace LightSwitchApplication.Implementation
     End Class
 
 End Namespace
-#Enable Warning BC42016 ' Conversion from 'Boolean' to 'String' is not implicit.
