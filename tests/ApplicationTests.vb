@@ -4,7 +4,7 @@ Imports Microsoft.LightSwitch.Internal
 Imports Xunit
 Imports Impl = ApplicationData.Implementation
 
-Public Class JobTests
+Public Class ApplicationTests
     <Fact>
     Public Sub StartMakesTheApplicationThatModuleFactoryHandsBack()
         Dim server = Program.Start()
